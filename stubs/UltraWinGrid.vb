@@ -154,7 +154,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Me.changed = changed
             AddHandler grid.CellBeginEdit, Sub() text = Convert.ToString(grid.CurrentCell.FormattedValue)
             AddHandler grid.EditingControlShowing, AddressOf EditingControlShowing
-            AddHandler grid.CurrentCellDirtyStateChanged, AddressOf CurrentCellDirtyStateChanged
+            AddHandler grid.CellContentClick, AddressOf CellContentClick
             AddHandler grid.DataError, AddressOf DataError
         End Sub
 
@@ -182,8 +182,8 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         ' A check box has no editing control: its click is the change.
-        Private Sub CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As EventArgs)
-            If grid.IsCurrentCellDirty AndAlso grid.EditingControl Is Nothing Then
+        Private Sub CellContentClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+            If TypeOf grid.CurrentCell Is DataGridViewCheckBoxCell AndAlso grid.IsCurrentCellInEditMode Then
                 changed()
                 grid.CommitEdit(DataGridViewDataErrorContexts.Commit)
             End If

@@ -171,8 +171,7 @@ Namespace Infragistics.Win
         End Sub
 
         Friend Overrides Function CreateCell() As DataGridViewCell
-            Return New DataGridViewCheckBoxCell(ThreeState) With {.ValueType = Settings.DataType,
-                .TrueValue = True, .FalseValue = False, .IndeterminateValue = DBNull.Value}
+            Return New CheckCell(ThreeState) With {.ValueType = Settings.DataType}
         End Function
     End Class
 
@@ -192,6 +191,27 @@ Namespace Infragistics.Win
 
         Public Overrides Function Clone() As Object
             Return New TextCell With {.ValueType = ValueType, .Tag = Tag}
+        End Function
+    End Class
+
+    ''' <summary>A check box cell that stores True or False, and DBNull for the third state.</summary>
+    Friend Class CheckCell
+        Inherits DataGridViewCheckBoxCell
+
+        Friend Sub New(ByVal threeState As Boolean)
+            MyBase.New(threeState)
+        End Sub
+
+        Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, ByVal formattedValueTypeConverter As TypeConverter, ByVal valueTypeConverter As TypeConverter) As Object
+            If TypeOf formattedValue Is CheckState Then
+                If CType(formattedValue, CheckState) = CheckState.Indeterminate Then Return DBNull.Value
+                Return CType(formattedValue, CheckState) = CheckState.Checked
+            End If
+            Return CBool(formattedValue)
+        End Function
+
+        Public Overrides Function Clone() As Object
+            Return New CheckCell(ThreeState) With {.ValueType = ValueType, .Tag = Tag}
         End Function
     End Class
 
