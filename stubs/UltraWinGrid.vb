@@ -136,8 +136,9 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     ''' <summary>
-    ''' Calls back while a cell of a grid is edited, as its text or choice changes; a choice or a
-    ''' click on a check box is then committed at once, and a value the cell cannot take refused.
+    ''' Calls back, where asked, while a cell of a grid is edited, as its text or choice changes; a
+    ''' choice or a click on a check box is then committed at once, and a value the cell cannot
+    ''' take is refused.
     ''' </summary>
     Friend Class EditWatcher
         Private ReadOnly grid As DataGridView
@@ -176,7 +177,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Private Sub EditingTextChanged(ByVal sender As Object, ByVal e As EventArgs)
             If grid.IsCurrentCellInEditMode AndAlso DirectCast(sender, Control).Text <> text Then
                 text = DirectCast(sender, Control).Text
-                changed()
+                changed?.Invoke()
                 If TypeOf sender Is ComboBox Then grid.CommitEdit(DataGridViewDataErrorContexts.Commit)
             End If
         End Sub
@@ -184,7 +185,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ' A check box has no editing control: its click is the change.
         Private Sub CellContentClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
             If TypeOf grid.CurrentCell Is DataGridViewCheckBoxCell AndAlso grid.IsCurrentCellInEditMode Then
-                changed()
+                changed?.Invoke()
                 grid.CommitEdit(DataGridViewDataErrorContexts.Commit)
             End If
         End Sub
@@ -477,7 +478,7 @@ Namespace Infragistics.Win.UltraWinGrid
             AllowUserToAddRows = False
             ScrollBars = Windows.Forms.ScrollBars.None
             EditMode = DataGridViewEditMode.EditOnEnter
-            EditWatcher.Watch(Me, Sub() Return)
+            EditWatcher.Watch(Me, Nothing)
             Columns.Add("Cell", "")
             Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             Rows.Add()

@@ -234,7 +234,7 @@ Namespace Infragistics.Win
         End Sub
 
         Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, ByVal valueTypeConverter As TypeConverter, ByVal formattedValueTypeConverter As TypeConverter, ByVal context As DataGridViewDataErrorContexts) As Object
-            Dim item As ValueListItem = list.GetItems().Find(Function(i) Not storesText AndAlso Object.Equals(i.DataValue, value))
+            Dim item As ValueListItem = If(storesText, Nothing, list.GetItems().Find(Function(i) Object.Equals(i.DataValue, value)))
             Return If(item Is Nothing, Convert.ToString(value), item.DisplayText)
         End Function
 
