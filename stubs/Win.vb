@@ -288,7 +288,7 @@ End Namespace
 Namespace Infragistics.Win.UltraWinMaskedEdit
 
     Public Enum MaskMode
-        Raw
+        [Default]
         IncludeLiterals
         IncludeBoth
     End Enum
