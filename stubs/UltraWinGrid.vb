@@ -289,8 +289,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Set(ByVal value As IValueList)
                 Column.Tag = value
                 For Each row As DataGridViewRow In Column.DataGridView.Rows
-                    Dim editor As EmbeddableEditorBase = DirectCast(row.Cells(Column.Index).Tag, EmbeddableEditorBase)
-                    If editor Is Nothing Then row.Cells(Column.Index) = UltraGrid.MakeCell(Column, Nothing)
+                    If row.Cells(Column.Index).Tag Is Nothing Then row.Cells(Column.Index) = UltraGrid.MakeCell(Column, Nothing)
                 Next
             End Set
         End Property
