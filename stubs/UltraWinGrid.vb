@@ -405,16 +405,15 @@ Namespace Infragistics.Win.UltraWinGrid
         Friend Grid As UltraGrid
         Private row As UltraGridRow
         Private savedValues As Object()
-        Private savedEditors As Object()
+        Private savedEditors As EmbeddableEditorBase()
 
         Friend Sub Open(ByVal row As UltraGridRow)
             Me.row = row
-            Dim cells As DataGridViewCellCollection = Grid.Rows(row.Index).Cells
             savedValues = New Object(Grid.ColumnCount - 1) {}
-            savedEditors = New Object(Grid.ColumnCount - 1) {}
+            savedEditors = New EmbeddableEditorBase(Grid.ColumnCount - 1) {}
             For i As Integer = 0 To Grid.ColumnCount - 1
-                savedValues(i) = cells(i).Value
-                savedEditors(i) = cells(i).Tag
+                savedValues(i) = row.Cells(Grid.Columns(i).Name).Value
+                savedEditors(i) = row.Cells(Grid.Columns(i).Name).Editor
             Next
             Visible = True
             BringToFront()
@@ -433,10 +432,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 If saveChanges Then proxy.EndEdit() Else proxy.CancelEdit()
             Next
             If Not saveChanges Then
-                Dim cells As DataGridViewCellCollection = Grid.Rows(row.Index).Cells
                 For i As Integer = 0 To Grid.ColumnCount - 1
-                    cells(i) = UltraGrid.MakeCell(Grid.Columns(i), DirectCast(savedEditors(i), EmbeddableEditorBase))
-                    cells(i).Value = savedValues(i)
+                    row.Cells(Grid.Columns(i).Name).Editor = savedEditors(i)
+                    row.Cells(Grid.Columns(i).Name).Value = savedValues(i)
                 Next
             End If
             Visible = False
