@@ -155,9 +155,9 @@ Public Class frmCellValueList
             ' Up to 8 integer digits and 2 decimals with an optional sign. For example, 100D fits
             ' in 3 of the 8 digits.
             es.MaskInput = "$ -nn,nnn,nnn.nn"
-            ' The two-argument Add stores the editor as the item's data value and the text as its
+            ' The text is both the item's data value, which the FieldType cell stores, and its
             ' display. Tag is what the row handlers read back.
-            editorsValueList.ValueListItems.Add(CurrencyEditor, "Currency").Tag = CurrencyEditor
+            editorsValueList.ValueListItems.Add("Currency").Tag = CurrencyEditor
 
             ' Double (as Number)
             '
@@ -166,7 +166,7 @@ Public Class frmCellValueList
             ' Allows 8 digits before the point and 4 after.
             es.MaskInput = "-nnnnnnnn.nnnn"
             ed = New Infragistics.Win.EditorWithMask(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            editorsValueList.ValueListItems.Add(ed, "Double").Tag = ed
+            editorsValueList.ValueListItems.Add("Double").Tag = ed
 
             ' Integer (as Number)
             '
@@ -176,7 +176,7 @@ Public Class frmCellValueList
             ' Eight digits top out at 99,999,999, well below Int32's 2,147,483,647, so typed input
             ' cannot overflow.
             es.MaskInput = "-nnnnnnnn"
-            editorsValueList.ValueListItems.Add(ed, "Integer").Tag = ed
+            editorsValueList.ValueListItems.Add("Integer").Tag = ed
 
             ' IPv4 Address (as String)
             '
@@ -185,7 +185,7 @@ Public Class frmCellValueList
             Dim strEditor As Infragistics.Win.EditorWithMask
             strEditor = New Infragistics.Win.EditorWithMask(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
             es.MaskInput = "nnn\.nnn\.nnn\.nnn"
-            editorsValueList.ValueListItems.Add(strEditor, "IPv4 Address").Tag = strEditor
+            editorsValueList.ValueListItems.Add("IPv4 Address").Tag = strEditor
 
 
             '
@@ -197,7 +197,7 @@ Public Class frmCellValueList
             PhoneEditor = New Infragistics.Win.EditorWithMask(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
 
             es.MaskInput = "(###) ###-####"
-            editorsValueList.ValueListItems.Add(PhoneEditor, "Phone").Tag = PhoneEditor
+            editorsValueList.ValueListItems.Add("Phone").Tag = PhoneEditor
 
 
             ' Bool (as Drop-Down)
@@ -210,7 +210,7 @@ Public Class frmCellValueList
             es.ValueList = VL
             Dim YesNoEditor As Infragistics.Win.EditorWithCombo
             YesNoEditor = New Infragistics.Win.EditorWithCombo(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            editorsValueList.ValueListItems.Add(YesNoEditor, "Drop-down Yes/No Options").Tag = YesNoEditor
+            editorsValueList.ValueListItems.Add("Drop-down Yes/No Options").Tag = YesNoEditor
 
 
             ' Bool (as Option Set)
@@ -223,7 +223,7 @@ Public Class frmCellValueList
             es.ValueList = VL
             Dim OptEditor As Infragistics.Win.OptionSetEditor
             OptEditor = New Infragistics.Win.OptionSetEditor(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            editorsValueList.ValueListItems.Add(OptEditor, "Yes/No Option Set").Tag = OptEditor
+            editorsValueList.ValueListItems.Add("Yes/No Option Set").Tag = OptEditor
 
 
             ' Bool (as Check Box)
@@ -231,7 +231,7 @@ Public Class frmCellValueList
             es.DataType = GetType(Boolean)
             Dim BoolEditor As Infragistics.Win.CheckEditor
             BoolEditor = New Infragistics.Win.CheckEditor(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            editorsValueList.ValueListItems.Add(BoolEditor, "True/False Checkbox").Tag = BoolEditor
+            editorsValueList.ValueListItems.Add("True/False Checkbox").Tag = BoolEditor
 
             ' Bool (as three-state Check Box)
             es = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings
@@ -242,7 +242,7 @@ Public Class frmCellValueList
             ' ThreeState lets the box show and store DBNull as a third state, which the sample row
             ' relies on.
             be3.ThreeState = True
-            editorsValueList.ValueListItems.Add(BoolNullEditor, "True/False/DBNull Checkbox").Tag = BoolNullEditor
+            editorsValueList.ValueListItems.Add("True/False/DBNull Checkbox").Tag = BoolNullEditor
 
 
             ' DateTime (as Date)
@@ -250,27 +250,27 @@ Public Class frmCellValueList
             es.DataType = GetType(Date)
             es.MaskInput = "mm/dd/yyyy"
             ed = New Infragistics.Win.DateTimeEditor(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            editorsValueList.ValueListItems.Add(ed, "Date").Tag = ed
+            editorsValueList.ValueListItems.Add("Date").Tag = ed
 
             ' DateTime (as Time)
             es = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings
             es.DataType = GetType(Date)
             es.MaskInput = "hh:mm:ss tt"
             ed = New Infragistics.Win.EditorWithMask(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            editorsValueList.ValueListItems.Add(ed, "Time").Tag = ed
+            editorsValueList.ValueListItems.Add("Time").Tag = ed
 
             ' DateTime (as Date & Time)
             es = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings
             es.DataType = GetType(Date)
             es.MaskInput = "mm/dd/yy hh:mm:ss"
             ed = New Infragistics.Win.DateTimeEditor(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            editorsValueList.ValueListItems.Add(ed, "Date & Time").Tag = ed
+            editorsValueList.ValueListItems.Add("Date & Time").Tag = ed
 
             ' Int32 (as Progress Bar)
             es = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings
             es.DataType = GetType(Int32)
             ed = New Infragistics.Win.UltraWinProgressBar.ProgressBarEditor(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            editorsValueList.ValueListItems.Add(ed, "Progress Bar").Tag = ed
+            editorsValueList.ValueListItems.Add("Progress Bar").Tag = ed
 
             ' 
             ' Int32 via value list
@@ -288,7 +288,7 @@ Public Class frmCellValueList
             es.ValueList = VL
             es.DataType = GetType(Int32)
             ed = New Infragistics.Win.EditorWithCombo(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            editorsValueList.ValueListItems.Add(ed, "Drop-down using ValueList").Tag = ed
+            editorsValueList.ValueListItems.Add("Drop-down using ValueList").Tag = ed
 
             ' Lookup table, as Int32
             ' Implements dropdown using UltraDropDown
@@ -312,7 +312,7 @@ Public Class frmCellValueList
             es.ValueList = dd
             es.DataType = GetType(Int32)
             ed = New Infragistics.Win.EditorWithCombo(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            editorsValueList.ValueListItems.Add(ed, "Drop-down using UltraDropDown").Tag = ed
+            editorsValueList.ValueListItems.Add("Drop-down using UltraDropDown").Tag = ed
 
         End If
 

@@ -109,10 +109,10 @@ Public Class frmCellValueListWithRowEditTemplate
         editor = New Infragistics.Win.EditorWithMask( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
         ownerChangeSettings.MaskInput = "$ -nn,nnn,nnn.nn"
-        ' Here the editor is the item's data value and "Currency" its display text. Lookups use
-        ' only the display text and the Tag. The mask takes an optional minus, up to eight integer
-        ' digits with group separators and two decimals, e.g. 12,345,678.90.
-        Me.editorsValueList.ValueListItems.Add(editor, "Currency").Tag = editor
+        ' "Currency" is both the item's data value, which the FieldType cell stores, and its display
+        ' text. Lookups use only the display text and the Tag. The mask takes an optional minus, up
+        ' to eight integer digits with group separators and two decimals, e.g. 12,345,678.90.
+        Me.editorsValueList.ValueListItems.Add("Currency").Tag = editor
 
         '######Floating point editor######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -122,7 +122,7 @@ Public Class frmCellValueListWithRowEditTemplate
         ownerChangeSettings.MaskInput = "-nnnnnnnn.nnnn"
         editor = New Infragistics.Win.EditorWithMask( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
-        Me.editorsValueList.ValueListItems.Add(editor, "Double").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Double").Tag = editor
 
         '######Integer######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -133,7 +133,7 @@ Public Class frmCellValueListWithRowEditTemplate
         ' Up to eight digits with an optional minus, so the widest value is -99999999, within
         ' Int32.
         ownerChangeSettings.MaskInput = "-nnnnnnnn"
-        Me.editorsValueList.ValueListItems.Add(editor, "Integer").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Integer").Tag = editor
 
         '######IP Address######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -144,7 +144,7 @@ Public Class frmCellValueListWithRowEditTemplate
         ' Each group takes up to three digits. The escaped dots are literals, so they are kept in
         ' the stored string.
         ownerChangeSettings.MaskInput = "nnn\.nnn\.nnn\.nnn"
-        Me.editorsValueList.ValueListItems.Add(editor, "IPv4 Address").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("IPv4 Address").Tag = editor
 
         '######Phone######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -153,7 +153,7 @@ Public Class frmCellValueListWithRowEditTemplate
         editor = New Infragistics.Win.EditorWithMask( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
         ownerChangeSettings.MaskInput = "(###) ###-####"
-        Me.editorsValueList.ValueListItems.Add(editor, "Phone").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Phone").Tag = editor
 
         '######Yes & No Drop-down options######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -164,7 +164,7 @@ Public Class frmCellValueListWithRowEditTemplate
         ownerChangeSettings.ValueList = yesNoValues
         editor = New Infragistics.Win.EditorWithCombo( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
-        Me.editorsValueList.ValueListItems.Add(editor, "Drop-down Yes/No Options").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Drop-down Yes/No Options").Tag = editor
 
         '######Yes & No Option Set######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -175,14 +175,14 @@ Public Class frmCellValueListWithRowEditTemplate
         ownerChangeSettings.ValueList = yesNoValues
         editor = New Infragistics.Win.OptionSetEditor( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
-        Me.editorsValueList.ValueListItems.Add(editor, "Yes/No Option Set").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Yes/No Option Set").Tag = editor
 
         '######True/False Checkbox######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
         ownerChangeSettings.DataType = GetType(System.Boolean)
         editor = New Infragistics.Win.CheckEditor( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
-        Me.editorsValueList.ValueListItems.Add(editor, "True/False Checkbox").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("True/False Checkbox").Tag = editor
 
         '######True/False/DBNull Checkbox######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -192,7 +192,7 @@ Public Class frmCellValueListWithRowEditTemplate
         ' ThreeState adds a third, indeterminate state, so the DBNull seed value in Load can be
         ' shown.
         CType(editor, Infragistics.Win.CheckEditor).ThreeState = True
-        Me.editorsValueList.ValueListItems.Add(editor, "True/False/DBNull Checkbox").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("True/False/DBNull Checkbox").Tag = editor
 
         '######Date######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -201,7 +201,7 @@ Public Class frmCellValueListWithRowEditTemplate
         ownerChangeSettings.MaskInput = "mm/dd/yyyy"
         editor = New Infragistics.Win.DateTimeEditor( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
-        Me.editorsValueList.ValueListItems.Add(editor, "Date").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Date").Tag = editor
 
         '######Time######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -212,7 +212,7 @@ Public Class frmCellValueListWithRowEditTemplate
         ownerChangeSettings.MaskInput = "hh:mm:ss tt"
         editor = New Infragistics.Win.EditorWithMask( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
-        Me.editorsValueList.ValueListItems.Add(editor, "Time").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Time").Tag = editor
 
         '######DateTime######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -221,14 +221,14 @@ Public Class frmCellValueListWithRowEditTemplate
         ownerChangeSettings.MaskInput = "mm/dd/yy hh:mm:ss"
         editor = New Infragistics.Win.DateTimeEditor( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
-        Me.editorsValueList.ValueListItems.Add(editor, "Date & Time").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Date & Time").Tag = editor
 
         '######Progress Bar######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
         ownerChangeSettings.DataType = GetType(System.Int32)
         editor = New Infragistics.Win.UltraWinProgressBar.ProgressBarEditor( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
-        Me.editorsValueList.ValueListItems.Add(editor, "Progress Bar").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Progress Bar").Tag = editor
 
         '######Drop-down using ValueList######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -244,7 +244,7 @@ Public Class frmCellValueListWithRowEditTemplate
         ownerChangeSettings.DataType = GetType(Int32)
         editor = New Infragistics.Win.EditorWithCombo( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
-        Me.editorsValueList.ValueListItems.Add(editor, "Drop-down using ValueList").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Drop-down using ValueList").Tag = editor
 
         '######Drop-down using UltraDropDown######
         ownerChangeSettings = New Infragistics.Win.UltraWinEditors.DefaultEditorOwnerSettings()
@@ -274,7 +274,7 @@ Public Class frmCellValueListWithRowEditTemplate
         ownerChangeSettings.DataType = GetType(Int32)
         editor = New Infragistics.Win.EditorWithCombo( _
                 New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(ownerChangeSettings))
-        Me.editorsValueList.ValueListItems.Add(editor, "Drop-down using UltraDropDown").Tag = editor
+        Me.editorsValueList.ValueListItems.Add("Drop-down using UltraDropDown").Tag = editor
 
         Return Me.editorsValueList
     End Function

@@ -110,7 +110,7 @@ Namespace Infragistics.Win.UltraWinGrid
             If editor IsNot Nothing Then
                 cell = editor.CreateCell()
             ElseIf column.Tag IsNot Nothing Then
-                cell = New ValueListCell(DirectCast(column.Tag, IValueList), True)
+                cell = New ValueListCell(DirectCast(column.Tag, IValueList))
             Else
                 cell = New DataGridViewTextBoxCell
             End If

@@ -143,7 +143,7 @@ Namespace Infragistics.Win
         End Sub
 
         Friend Overrides Function CreateCell() As DataGridViewCell
-            Return New ValueListCell(Settings.ValueList, False) With {.ValueType = Settings.DataType}
+            Return New ValueListCell(Settings.ValueList) With {.ValueType = Settings.DataType}
         End Function
     End Class
 
@@ -216,32 +216,30 @@ Namespace Infragistics.Win
     End Class
 
     ''' <summary>
-    ''' A drop-down cell of a list's display texts. It stores the chosen item's data value, or its
-    ''' text where storesText is set (a column's list); a value the list lacks shows as its own text.
+    ''' A drop-down cell of a list's display texts. It stores the chosen item's data value; a value
+    ''' the list lacks shows as its own text.
     ''' </summary>
     Friend Class ValueListCell
         Inherits DataGridViewComboBoxCell
 
         Private ReadOnly list As IValueList
-        Private ReadOnly storesText As Boolean
 
-        Friend Sub New(ByVal list As IValueList, ByVal storesText As Boolean)
+        Friend Sub New(ByVal list As IValueList)
             Me.list = list
-            Me.storesText = storesText
             For Each item As ValueListItem In list.GetItems()
                 Items.Add(item.DisplayText)
             Next
         End Sub
 
         Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, ByVal valueTypeConverter As TypeConverter, ByVal formattedValueTypeConverter As TypeConverter, ByVal context As DataGridViewDataErrorContexts) As Object
-            Dim item As ValueListItem = If(storesText, Nothing, list.GetItems().Find(Function(i) Object.Equals(i.DataValue, value)))
+            Dim item As ValueListItem = list.GetItems().Find(Function(i) Object.Equals(i.DataValue, value))
             Return If(item Is Nothing, Convert.ToString(value), item.DisplayText)
         End Function
 
         Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, ByVal formattedValueTypeConverter As TypeConverter, ByVal valueTypeConverter As TypeConverter) As Object
             Dim item As ValueListItem = list.GetItems().Find(Function(i) String.Equals(i.DisplayText, formattedValue))
             If item Is Nothing Then Throw New FormatException(String.Format("""{0}"" is not in the list.", formattedValue))
-            Return If(storesText, item.DisplayText, item.DataValue)
+            Return item.DataValue
         End Function
 
         ' Paints "&" as itself, not as a mnemonic prefix.
@@ -250,7 +248,7 @@ Namespace Infragistics.Win
         End Sub
 
         Public Overrides Function Clone() As Object
-            Return New ValueListCell(list, storesText) With {.ValueType = ValueType, .Tag = Tag}
+            Return New ValueListCell(list) With {.ValueType = ValueType, .Tag = Tag}
         End Function
     End Class
 
