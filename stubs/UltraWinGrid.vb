@@ -505,10 +505,8 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
             Dim template As UltraGridRowEditTemplate = TryCast(Parent, UltraGridRowEditTemplate)
-            If (keyData = Keys.Enter OrElse keyData = Keys.Escape) AndAlso template IsNot Nothing Then
-                If keyData = Keys.Enter Then EndEdit()
-                Return template.PressDialogButton(keyData)
-            End If
+            ' Enter and Esc press the template's buttons; OK's Close(True) ends this edit.
+            If template IsNot Nothing AndAlso template.PressDialogButton(keyData) Then Return True
             Return MyBase.ProcessDialogKey(keyData)
         End Function
     End Class
