@@ -281,7 +281,7 @@ Public Class frmCellValueListWithRowEditTemplate
 
 #End Region
 
-    Private Sub frmCellValueList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCellValueListWithRowEditTemplate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'create the data we want to edit in the grid
         Dim table As New DataTable()
         table.Columns.Add("FieldType", GetType(System.String))
