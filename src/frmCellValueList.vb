@@ -238,10 +238,9 @@ Public Class frmCellValueList
             es.DataType = GetType(Boolean)
             Dim BoolNullEditor As Infragistics.Win.CheckEditor
             BoolNullEditor = New Infragistics.Win.CheckEditor(New Infragistics.Win.UltraWinEditors.DefaultEditorOwner(es))
-            Dim be3 As Infragistics.Win.CheckEditor = BoolNullEditor
             ' ThreeState lets the box show and store DBNull as a third state, which the sample row
             ' relies on.
-            be3.ThreeState = True
+            BoolNullEditor.ThreeState = True
             editorsValueList.ValueListItems.Add("True/False/DBNull Checkbox").Tag = BoolNullEditor
 
 
