@@ -76,20 +76,20 @@ Public Class frmCellValueList
             Dim vl As Infragistics.Win.ValueList
 
             Dim ed As Infragistics.Win.EmbeddableEditorBase
-            Dim stringIndex As Integer
+            Dim valueListItemIndex As Integer
 
             ' While the drop-down is still in edit mode, Text holds the pending choice, and Value
             ' may still hold the old one.
             cellText = e.Cell.Text
             vl = GetEditorsValueList()
 
-            stringIndex = vl.FindStringExact(cellText)
+            valueListItemIndex = vl.FindStringExact(cellText)
 
             ed = Nothing
 
-            If stringIndex >= 0 Then
+            If valueListItemIndex >= 0 Then
                 ' The ValueList Text()s directly match the EditorName() property of our EmbeddableEditorBase-derived Editor()s
-                ed = DirectCast(vl.ValueListItems(stringIndex).Tag, Infragistics.Win.EmbeddableEditorBase)
+                ed = DirectCast(vl.ValueListItems(valueListItemIndex).Tag, Infragistics.Win.EmbeddableEditorBase)
             End If
 
             e.Cell.Row.Cells("FieldValue").Editor = ed
